@@ -251,9 +251,7 @@ Public Class Regist_Exec
         Status_Update(URL_Status.skip)
 
         ' The loop counter is the shared field, so the row where it stops becomes current for
-        ' every handler. On the last row Status_Update records skip in the database but leaves the
-        ' grid cell unchanged, so this loop finds that same row still shown as not registered and
-        ' loads it again.
+        ' every handler.
         For i = i To iMax
             If URL_List.Item("Status_Code", i).Value = URL_Status.Not_Registed Then
                 URL_List.Rows(i).Selected = True
@@ -291,11 +289,10 @@ Public Class Regist_Exec
     End Sub
 
     ''' <summary>
-    ''' Writes status to the database row whose id matches grid row i. Unless i is the last row, it
-    ''' then paints row i, moves i to the very next row whatever that row's stored status, and opens
-    ''' it; on the last row it records the status, shows the completion message and leaves the grid
-    ''' cell as it was. DocumentCompleted is one caller, so the next navigation starts from inside a
-    ''' browser event.
+    ''' Writes status to the database row whose id matches grid row i and paints row i. Unless i is
+    ''' the last row, it then moves i to the very next row whatever that row's stored status, and
+    ''' opens it; on the last row it shows the completion message. DocumentCompleted is one caller,
+    ''' so the next navigation starts from inside a browser event.
     ''' </summary>
     Private Sub Status_Update(ByVal status As Integer)
         With Regist_info
@@ -310,10 +307,10 @@ Public Class Regist_Exec
             .oleConn.Close()
         End With
 
+        ' Set_Status must run before the increment, because it paints whatever row i names at
+        ' the moment it is called.
+        Set_Status(status)
         If i < iMax Then
-            ' Set_Status must run before the increment, because it paints whatever row i names at
-            ' the moment it is called.
-            Set_Status(status)
             i += 1
             URL_List.Rows(i).Selected = True
             If i > 20 Then
