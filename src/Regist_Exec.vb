@@ -1953,7 +1953,7 @@ Public Class Regist_Exec
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim ii As Integer
 
-        Regist_HTML.ID.Text = URL_List.Item("id", i).Value
+        Regist_HTML.ID.Text = URL_List.Item("ID", i).Value
         Regist_HTML.URL.Text = URL_List.Item("URL", i).Value
         If i = 0 Then
             Regist_HTML.HTML_ID.Text = "1"

@@ -14,6 +14,7 @@ Public Class Harness
     Public Shared Messages As New List(Of String)
     ' Acts on a modal dialog other than a message box, when one is open.
     Public Shared OnDialog As Action(Of Form)
+    Private Shared busy As Boolean
     Private Shared WithEvents Watch As New Timer With {.Interval = 100}
 
     <OneTimeSetUp>
@@ -40,8 +41,13 @@ Public Class Harness
             If f.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf f.Modal AndAlso OnDialog IsNot Nothing Then
-                OnDialog(f)
+            ElseIf f.Modal AndAlso OnDialog IsNot Nothing AndAlso Not busy Then
+                ' Posted, so that a message box the action opens is met by the next tick.
+                busy = True
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    OnDialog(f)
+                                                    busy = False
+                                                End Sub))
             End If
         Next
     End Sub
