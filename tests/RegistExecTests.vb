@@ -65,6 +65,29 @@ Public Class RegistExecTests
         Assert.AreEqual({"登録済み", "登録禁止", "登録先不明"}, {f.URL_List.Item("Status_Disp", 1).Value, f.URL_List.Item("Status_Disp", 2).Value, f.URL_List.Item("Status_Disp", 3).Value})
     End Sub
 
+    ' The first phrase in the rule's order decides; some phrases leave the row unrecorded.
+    <Test>
+    Public Sub ResultPage_FirstMatchingPhraseDecidesTheStatus()
+        Dim page As String = IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "pages", "other.html")
+        Dim original As Byte() = IO.File.ReadAllBytes(page)
+        Dim cases As New Dictionary(Of String, Long) From {
+            {"メール送信失敗 認証用パスエラー", 9L}, {"認証用パスエラー 新規登録完了", 0L}, {"新規登録完了 認証用メール", 9L},
+            {"二重登録エラー Page Not Found", 2L}, {"Page Not Found Error", 1L}, {"Internal Server Error", 4L}, {"タイムアウト", 0L}}
+        Try
+            For Each c In cases
+                IO.File.WriteAllText(page, "<html><body>" & c.Key & "</body></html>")
+                Harness.NewDatabase("update url set status=5 where id<4;")
+                Dim f = Start()
+                Harness.WaitFor(Function() ("" & f.GetType().GetField("IE_Text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)).Contains(c.Key))
+                Assert.AreEqual(c.Value, Status(4), c.Key)
+                Assert.AreEqual(c.Key.Contains("認証用メール"), Harness.Messages.Exists(Function(m) m.StartsWith("認証用メール")), c.Key)
+                Harness.CloseAll()
+            Next
+        Finally
+            IO.File.WriteAllBytes(page, original)
+        End Try
+    End Sub
+
     <Test>
     Public Sub Skip_RowClick_Reload_AndClose()
         Harness.NewDatabase("update url set url=(select url from url where id=1) where id=2;")
