@@ -57,6 +57,8 @@ Partial Class Regist_Activate
         '
         'Regist_Activate
         '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AcceptButton = Me.btn_regist
         Me.ClientSize = New System.Drawing.Size(382, 75)
         Me.Controls.Add(Me.IE)

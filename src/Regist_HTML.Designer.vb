@@ -93,6 +93,8 @@ Partial Class Regist_HTML
         '
         'Regist_HTML
         '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AcceptButton = Me.Button1
         Me.CancelButton = Me.Button2
         Me.ClientSize = New System.Drawing.Size(482, 125)
