@@ -303,8 +303,11 @@ Public Class Regist_Exec
             ' is built by concatenation: status 9 and id 12 give update url set status=9 where
             ' id=12;.
             .oleCmd.CommandText = "update url set status=" & status & " where id=" & CInt(URL_List.Item("ID", i).Value) & ";"
-            .oleCmd.ExecuteNonQuery()
-            .oleConn.Close()
+            Try
+                .oleCmd.ExecuteNonQuery()
+            Finally
+                .oleConn.Close()
+            End Try
         End With
 
         ' Set_Status must run before the increment, because it paints whatever row i names at
@@ -1030,9 +1033,10 @@ Public Class Regist_Exec
                     End If
                 ElseIf (ii - InStrRev(IE_Text, "画面サムネイルURL(120x120)", ii)) < 250 Then
                     ' Thumbnail, mobile and in-world address labels leave Furl2 empty and put the
-                    ' link page address into Fto_admin, which these three branches write without
-                    ' checking that it exists.
-                    Fto_admin.value = .r_link_url.Text
+                    ' link page address into Fto_admin when the page has one.
+                    If Fto_admin IsNot Nothing Then
+                        Fto_admin.value = .r_link_url.Text
+                    End If
                     If Fsougo IsNot Nothing Then
                         If Fsougo.type = "radio" Then
                             Fsougo.value = 1
@@ -1040,7 +1044,9 @@ Public Class Regist_Exec
                         End If
                     End If
                 ElseIf (ii - InStrRev(IE_Text, "携帯用", ii)) < 250 Then
-                    Fto_admin.value = .r_link_url.Text
+                    If Fto_admin IsNot Nothing Then
+                        Fto_admin.value = .r_link_url.Text
+                    End If
                     If Fsougo IsNot Nothing Then
                         If Fsougo.type = "radio" Then
                             Fsougo.value = 1
@@ -1048,7 +1054,9 @@ Public Class Regist_Exec
                         End If
                     End If
                 ElseIf (ii - InStrRev(IE_Text, "セカンドライフ内アドレス", ii)) < 250 Then
-                    Fto_admin.value = .r_link_url.Text
+                    If Fto_admin IsNot Nothing Then
+                        Fto_admin.value = .r_link_url.Text
+                    End If
                     If Fsougo IsNot Nothing Then
                         If Fsougo.type = "radio" Then
                             Fsougo.value = 1
@@ -1059,7 +1067,9 @@ Public Class Regist_Exec
                     ' An image-URL label within 650 characters leaves Furl2 empty; Fto_admin then
                     ' carries the link page address inside the fixed sentence 相互リンクURLは「…」です。
                     ' followed by r_message.
-                    Fto_admin.value = "相互リンクURLは「" & .r_link_url.Text & "」です。" & .r_message.Text
+                    If Fto_admin IsNot Nothing Then
+                        Fto_admin.value = "相互リンクURLは「" & .r_link_url.Text & "」です。" & .r_message.Text
+                    End If
                     If Fsougo IsNot Nothing Then
                         If Fsougo.type = "radio" Then
                             Fsougo.value = 1
@@ -1074,25 +1084,27 @@ Public Class Regist_Exec
                     If ((ii - InStrRev(IE_Text, "画像", ii)) < 150 Or _
                         (ii - InStrRev(IE_Text, "商品PR画像", ii)) < 450 Or _
                         (ii - InStrRev(IE_Text, "イメージ画像", ii)) < 450) Then
-                        ii = InStrRev(IE_Text, "Fto_admin")
-                        ' Besides the backward check, the second test looks forward: the last リンク
-                        ' anywhere in the text lies after Fto_admin by less than 550 characters.
-                        ' With Fto_admin at 2000 and the last リンク at 2300 the gap of 300 passes; a
-                        ' gap of 0 or less fails.
-                        If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Or _
-                            (InStrRev(IE_Text, "リンク") - ii < 550 And InStrRev(IE_Text, "リンク") - ii > 0) Then
-                            Fto_admin.value = "相互リンクURLは「" & .r_link_url.Text & "」です。" & .r_message.Text
-                            If Fadd_kt IsNot Nothing Then
-                                Fadd_kt.value = .r_add_category.Text
-                            End If
-                        Else
-                            Fto_admin.value = .r_message.Text
-                            If Fadd_kt IsNot Nothing Then
-                                ii = InStrRev(IE_Text, "Fadd_kt")
-                                If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Then
-                                    Fadd_kt.value = .r_link_url.Text
-                                Else
+                        If Fto_admin IsNot Nothing Then
+                            ii = InStrRev(IE_Text, "Fto_admin")
+                            ' Besides the backward check, the second test looks forward: the last リンク
+                            ' anywhere in the text lies after Fto_admin by less than 550 characters.
+                            ' With Fto_admin at 2000 and the last リンク at 2300 the gap of 300 passes; a
+                            ' gap of 0 or less fails.
+                            If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Or _
+                                (InStrRev(IE_Text, "リンク") - ii < 550 And InStrRev(IE_Text, "リンク") - ii > 0) Then
+                                Fto_admin.value = "相互リンクURLは「" & .r_link_url.Text & "」です。" & .r_message.Text
+                                If Fadd_kt IsNot Nothing Then
                                     Fadd_kt.value = .r_add_category.Text
+                                End If
+                            Else
+                                Fto_admin.value = .r_message.Text
+                                If Fadd_kt IsNot Nothing Then
+                                    ii = InStrRev(IE_Text, "Fadd_kt")
+                                    If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Then
+                                        Fadd_kt.value = .r_link_url.Text
+                                    Else
+                                        Fadd_kt.value = .r_add_category.Text
+                                    End If
                                 End If
                             End If
                         End If
@@ -1174,17 +1186,19 @@ Public Class Regist_Exec
                 If link.type <> "textarea" And (link.value = "" Or link.value = "http://") Then
                     link.value = .r_link_url.Text
                 End If
-                ii = InStrRev(IE_Text, "Fto_admin")
-                If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Or _
-                            (InStrRev(IE_Text, "リンク") - ii < 550 And InStrRev(IE_Text, "リンク") - ii > 0) Then
-                    Fto_admin.value = .r_link_url.Text
-                    If Fadd_kt IsNot Nothing Then
-                        Fadd_kt.value = .r_add_category.Text
-                    End If
-                Else
-                    Fto_admin.value = .r_message.Text
-                    If Fadd_kt IsNot Nothing Then
-                        Fadd_kt.value = .r_add_category.Text
+                If Fto_admin IsNot Nothing Then
+                    ii = InStrRev(IE_Text, "Fto_admin")
+                    If (ii - InStrRev(IE_Text, "リンク", ii)) < 450 Or _
+                                (InStrRev(IE_Text, "リンク") - ii < 550 And InStrRev(IE_Text, "リンク") - ii > 0) Then
+                        Fto_admin.value = .r_link_url.Text
+                        If Fadd_kt IsNot Nothing Then
+                            Fadd_kt.value = .r_add_category.Text
+                        End If
+                    Else
+                        Fto_admin.value = .r_message.Text
+                        If Fadd_kt IsNot Nothing Then
+                            Fadd_kt.value = .r_add_category.Text
+                        End If
                     End If
                 End If
                 ' The guarded block repeats the proximity test and sets the final Fto_admin value;
@@ -1973,8 +1987,11 @@ Public Class Regist_Exec
             .oleConn.Open()
             .oleCmd.Connection = .oleConn
             .oleCmd.CommandText = "update url set fileid=" & CInt(URL_List.Item("HTML_ID", i).Value) & " where id >= " & CInt(URL_List.Item("ID", i).Value) & ";"
-            .oleCmd.ExecuteNonQuery()
-            .oleConn.Close()
+            Try
+                .oleCmd.ExecuteNonQuery()
+            Finally
+                .oleConn.Close()
+            End Try
             ' r_link_url is rebuilt exactly as IE_Navigated builds it, and the page is reloaded so
             ' the new address is filled in.
             .r_link_url.Text = HTML_Folder & "yomiseo" & Format(CInt(URL_List.Item("HTML_ID", i).Value), "000") & ".html"

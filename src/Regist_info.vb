@@ -194,9 +194,12 @@ Public Class Regist_info
         oleCmd.Parameters.AddWithValue("@r_keyword", r_keyword.Text)
         oleCmd.Parameters.AddWithValue("@r_add_category", r_add_category.Text)
         oleCmd.Parameters.AddWithValue("@r_message", r_message.Text)
-        oleCmd.ExecuteNonQuery()
-        oleCmd.Parameters.Clear()
-        oleConn.Close()
+        Try
+            oleCmd.ExecuteNonQuery()
+        Finally
+            oleCmd.Parameters.Clear()
+            oleConn.Close()
+        End Try
         wk_link_url = r_link_url.Text
         '
         Regist_Exec.Show()
@@ -213,10 +216,13 @@ Public Class Regist_info
         '
         ' URLのステータスを0に戻す
         oleCmd.CommandText = "update url set status=0;"
-        oleCmd.ExecuteNonQuery()
-        '
-        ' データベース接続遮断
-        oleConn.Close()
+        Try
+            oleCmd.ExecuteNonQuery()
+        Finally
+            '
+            ' データベース接続遮断
+            oleConn.Close()
+        End Try
 
     End Sub
 

@@ -54,6 +54,19 @@ Public Class RegistExecTests
         Assert.AreEqual("よろしくお願いします。", Field(f, "Fto_admin").value)
         Assert.IsTrue(Field(f, "Fsougo").checked)
         Assert.AreEqual(0L, Status(1))
+        ' A page without Fto_admin is still filled to its end, where the preview box is cleared.
+        Dim page As String = IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "pages", "form.html")
+        Dim original As Byte() = IO.File.ReadAllBytes(page)
+        Try
+            For Each html In {"リンク <input id=""link"">", "携帯用 <input id=""Furl2"">", "画像 <input id=""Furl2"">"}
+                IO.File.WriteAllText(page, "<html><body><input id=""Furl""><p>" & New String("x"c, 700) & "</p>" & html & "<input type=""checkbox"" id=""preview"" checked></body></html>")
+                Harness.CloseAll()
+                f = Start()
+                Harness.WaitFor(Function() Field(f, "preview") IsNot Nothing AndAlso Not Field(f, "preview").checked, 10)
+            Next
+        Finally
+            IO.File.WriteAllBytes(page, original)
+        End Try
     End Sub
 
     <Test>
