@@ -130,10 +130,10 @@ Public Class Regist_Exec
         Dim iv As Byte() = System.Convert.FromBase64String(EncodeIv)
         Dim cstream As System.Security.Cryptography.CryptoStream
         Dim des As System.Security.Cryptography.TripleDESCryptoServiceProvider
-        Dim enc As Byte()
+        Dim outputPlain As Byte()
         Dim mstream As System.IO.MemoryStream
         Dim inputEnc As String
-        Dim inputPlain As Byte()
+        Dim inputCipher As Byte()
 
 
         ' Reading the box later would return the last page name written by IE_Navigated, so this
@@ -155,7 +155,7 @@ Public Class Regist_Exec
                 inputEnc = .oleReader.Item("url").ToString
                 ' The column holds the ciphertext as Base64; a value that is not valid Base64
                 ' throws here and ends the load.
-                inputPlain = System.Convert.FromBase64String(inputEnc)
+                inputCipher = System.Convert.FromBase64String(inputEnc)
 
                 ' 復号器（デコーダ）の生成
                 des = New System.Security.Cryptography.TripleDESCryptoServiceProvider
@@ -176,19 +176,19 @@ Public Class Regist_Exec
                   System.Security.Cryptography.CryptoStreamMode.Write)
 
                 ' 復号化
-                cstream.Write(inputPlain, 0, inputPlain.Length)
+                cstream.Write(inputCipher, 0, inputCipher.Length)
                 ' Closing the CryptoStream writes the final block, with its padding removed, into
                 ' mstream and also closes mstream; MemoryStream.ToArray still works after closing,
                 ' which is why the bytes are read afterwards.
                 cstream.Close()
 
                 ' 復号データの文字列化
-                enc = mstream.ToArray()
+                outputPlain = mstream.ToArray()
                 mstream.Close()
 
                 ' The new cell's value starts as Nothing, so &= simply stores the decoded text;
                 ' the UTF-8 characters become a String through the concatenation.
-                URL_List.Item("URL", i).Value &= System.Text.Encoding.UTF8.GetChars(enc)
+                URL_List.Item("URL", i).Value &= System.Text.Encoding.UTF8.GetChars(outputPlain)
                 URL_List.Item("Status_Code", i).Value = .oleReader.Item("status")
                 URL_List.Item("HTML_ID", i).Value = .oleReader.Item("fileid")
 
@@ -363,7 +363,6 @@ Public Class Regist_Exec
         Dim sb As New System.Text.StringBuilder
         Dim enc As System.Text.Encoding
         Dim sr As System.IO.StreamReader
-        Dim s As String
 
         ' Later completions for the same navigation leave the buffer alone and add to it.
         If First Then
@@ -399,10 +398,9 @@ Public Class Regist_Exec
         '解放する
         sr.Close()
 
-        s = sb.ToString
         ' Because text accumulates, the checks below see every piece gathered since the last
         ' navigation, not only this document.
-        IE_Text &= s
+        IE_Text &= sb.ToString
 
         ' Only these three spellings of the closing tag count, since InStrRev compares exact
         ' characters here; a page ending with another casing or without a closing tag is never
